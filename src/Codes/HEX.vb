@@ -57,18 +57,16 @@ Namespace Codes
                         tmp = b.ToString()
                     End If
 
-                    _Hex = tmp.ToString()
-
-                    If _Hex.StartsWith("#") Then
-                        _Hex = _Hex.Substring(1)
+                    If tmp.StartsWith("#") Then
+                        tmp = tmp.Substring(1)
                     End If
 
                     ' Only the first six digits are read, so any pair after them is ignored. Fewer
                     ' than six digits, or a non-hex digit, throws.
                     Return Color.FromArgb(
-                        CInt("&h" & _Hex.Substring(0, 2)),
-                        CInt("&h" & _Hex.Substring(2, 2)),
-                        CInt("&h" & _Hex.Substring(4, 2))
+                        CInt("&h" & tmp.Substring(0, 2)),
+                        CInt("&h" & tmp.Substring(2, 2)),
+                        CInt("&h" & tmp.Substring(4, 2))
                     )
                 Else
                     Return Color.FromName(_Hex)
