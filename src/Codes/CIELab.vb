@@ -76,8 +76,8 @@ Namespace Codes
             Dim var_y As Double
             Dim var_z As Double
 
-            ' L=100, a=0, b=0 gives 1, 1 and 1 here. The CIEXYZ setters then clamp X to 0.9505, so
-            ' white becomes (0.9505, 1, 1).
+            ' L=100, a=0, b=0 gives 1, 1 and 1 here, which the D65 white below scales to
+            ' (0.9505, 1, 1.089).
             var_y = (CDbl(Me.L) + 16.0) / 116.0
             var_x = CDbl(Me.A) / 500.0 + var_y
             var_z = var_y - (CDbl(Me.B) / 200.0)
@@ -104,7 +104,7 @@ Namespace Codes
                 var_z = (var_z - 16.0 / 116.0) / 7.787
             End If
 
-            Return New CIEXYZ(var_x, var_y, var_z)
+            Return New CIEXYZ(var_x * 0.9505, var_y, var_z * 1.089)
         End Function
 
         Public Function ToColor() As Color

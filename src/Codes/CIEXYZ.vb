@@ -98,7 +98,7 @@ Namespace Codes
             ' This is the linear sRGB matrix. Out-of-gamut input gives components below 0 or above
             ' 1, which are clamped only after the transfer curve.
             variables(0) = Me.X * 3.241 - Me.Y * 1.5374 - Me.Z * 0.4986
-            variables(1) = -Me.X * 0.9692 + Me.Y * 1.876 - Me.Z * 0.0416
+            variables(1) = -Me.X * 0.9692 + Me.Y * 1.876 + Me.Z * 0.0416
             variables(2) = Me.X * 0.0556 - Me.Y * 0.204 + Me.Z * 1.057
 
             Dim index As Integer = 0
