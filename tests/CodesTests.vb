@@ -8,6 +8,7 @@ Public Class CodesTests
         Assert.Equal(Color.Orange.ToArgb(), New HEX("FFA500").ToColor().ToArgb())
         Assert.Equal("#FFA500", New HEX(255, 165, 0).ToString())
         Assert.Equal("#0A0B0C", New HEX(Color.FromArgb(10, 11, 12)).ToString())
+        Assert.Equal(Color.Red, New HEX("red").ToColor())
     End Sub
 
     <Fact>
@@ -15,6 +16,7 @@ Public Class CodesTests
         Assert.Equal(Color.Black, New HEX("#GG0000").ToColor())
         Assert.Equal(Color.Black, New HEX("").ToColor())
         Assert.Equal(Color.Transparent, New HEX().ToColor())
+        Assert.Equal(Color.Transparent, New HEX("none").ToColor())
     End Sub
 
     <Fact>

@@ -6,9 +6,10 @@ Namespace Codes
         End Sub
 
         Public Sub New(ByVal code As String)
-            ' The code is always stored with a leading "#"; the digits themselves are not checked
-            ' here.
-            If code.StartsWith("#") = False Then code = "#" & code
+            ' The code is stored with a leading "#" unless it is "none" or a colour name; the digits
+            ' themselves are not checked here.
+            If code.StartsWith("#") = False AndAlso code <> "none" AndAlso
+                Not Color.FromName(code).IsKnownColor Then code = "#" & code
             _Hex = code
         End Sub
 
