@@ -78,9 +78,9 @@ Namespace Codes
 
             ' L=100, a=0, b=0 gives 1, 1 and 1 here, which the D65 white below scales to
             ' (0.9505, 1, 1.089).
-            var_y = (CDbl(Me.L) + 16.0) / 116.0
-            var_x = CDbl(Me.A) / 500.0 + var_y
-            var_z = var_y - (CDbl(Me.B) / 200.0)
+            var_y = (Me.L + 16.0) / 116.0
+            var_x = Me.A / 500.0 + var_y
+            var_z = var_y - (Me.B / 200.0)
 
             Const ConversionFactor As Double = 0.206897
 
@@ -142,7 +142,7 @@ Namespace Codes
         End Function
 
         Public Function ToHSV() As HSV
-            Return CType(ToRGB.ToHSV, HSV)
+            Return ToRGB.ToHSV
         End Function
 
         Public Function ToYCbCr() As YCbCr

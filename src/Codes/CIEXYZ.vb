@@ -166,7 +166,7 @@ Namespace Codes
         End Function
 
         Public Function ToHSV() As HSV
-            Return CType(ToRGB().ToHSV(), HSV)
+            Return ToRGB().ToHSV()
         End Function
 
         Public Function ToYCbCr() As YCbCr
