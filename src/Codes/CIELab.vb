@@ -122,23 +122,19 @@ Namespace Codes
         End Function
 
         Public Function ToHSB() As HSB
-            Dim a = New RGB(ToColor)
-            Return a.ToHSB()
+            Return New RGB(ToColor).ToHSB()
         End Function
 
         Public Function ToHSL() As HSL
-            Dim a = New RGB(ToColor)
-            Return a.ToHSL()
+            Return New RGB(ToColor).ToHSL()
         End Function
 
         Public Function ToCMYK() As CMYK
-            Dim a = New RGB(ToColor)
-            Return a.ToCMYK
+            Return New RGB(ToColor).ToCMYK
         End Function
 
         Public Function ToYUV() As YUV
-            Dim a = New RGB(ToColor)
-            Return a.ToYUV
+            Return New RGB(ToColor).ToYUV
         End Function
 
         Public Function ToHSV() As HSV

@@ -93,13 +93,11 @@ Namespace Codes
         Public Shared Operator =(ByVal item1 As CMYK, ByVal item2 As CMYK) As Boolean
             ' Exact comparison of the stored Doubles. Clamping happens first, so a component set
             ' to 1.5 equals one set to 1.
-            Dim tmp As Boolean = item1.Cyan = item2.Cyan AndAlso item1.Magenta = item2.Magenta AndAlso item1.Yellow = item2.Yellow AndAlso item1.Black = item2.Black
-            Return tmp
+            Return item1.Cyan = item2.Cyan AndAlso item1.Magenta = item2.Magenta AndAlso item1.Yellow = item2.Yellow AndAlso item1.Black = item2.Black
         End Operator
 
         Public Shared Operator <>(ByVal item1 As CMYK, ByVal item2 As CMYK) As Boolean
-            Dim tmp As Boolean = item1.Cyan <> item2.Cyan OrElse item1.Magenta <> item2.Magenta OrElse item1.Yellow <> item2.Yellow OrElse item1.Black <> item2.Black
-            Return tmp
+            Return item1.Cyan <> item2.Cyan OrElse item1.Magenta <> item2.Magenta OrElse item1.Yellow <> item2.Yellow OrElse item1.Black <> item2.Black
         End Operator
 
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
